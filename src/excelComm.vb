@@ -1156,6 +1156,7 @@ Module excelComm
 
             ' This releases only the .NET wrappers. Excel stays open for the user because it was
             ' made visible above.
+            If System.Runtime.InteropServices.Marshal.IsComObject(appExcel) Then
             System.Runtime.InteropServices.Marshal.FinalReleaseComObject(xlWsReport)
             System.Runtime.InteropServices.Marshal.FinalReleaseComObject(LogSheet)
             System.Runtime.InteropServices.Marshal.FinalReleaseComObject(xlWsAvgPowerChart)
@@ -1172,6 +1173,7 @@ Module excelComm
             System.Runtime.InteropServices.Marshal.FinalReleaseComObject(xlChtArmsChart)
             System.Runtime.InteropServices.Marshal.FinalReleaseComObject(xlChtRef)
             System.Runtime.InteropServices.Marshal.FinalReleaseComObject(xlChtRef2)
+            End If
 
         Catch ex As Exception
             MsgBox("Export to .xls error.", MsgBoxStyle.Critical, "Error")

@@ -135,6 +135,7 @@ Partial Public Class frmMain
 
         tc.Enabled = True
         tc.TabPages(2).Enabled = False
+        btnNominal.Enabled = True
         MsgBox("Successfully connected to " & unit)
 
 
@@ -175,7 +176,7 @@ Partial Public Class frmMain
     Private Sub setNominalVthd(ByVal buffer As String)
         ' tempVthd is kept in a field because setNominalVFreqCrest judges and records it only
         ' after the second reply arrives.
-        tempVthd = System.Convert.ToDouble(ModificaSeparatoreDecimale(buffer))
+        tempVthd = System.Convert.ToDouble(SeparatoriNumeri.ModificaSeparatoreDecimale(buffer))
         ppaCom.WriteLine("CONFIG,1,2")
         ' The route is switched before MULTIL? is sent, so its reply goes to setNominalVFreqCrest
         ' and not back here.
@@ -193,45 +194,45 @@ Partial Public Class frmMain
         ' Split replaces the sized array. The reply needs at least three fields, in the order
         ' frequency, voltage, crest factor.
         responce = buffer.Split(","c)
-        dataValues(0) = System.Convert.ToDouble(ModificaSeparatoreDecimale(responce(0)))
-        dataValues(1) = System.Convert.ToDouble(ModificaSeparatoreDecimale(responce(1)))
-        dataValues(2) = System.Convert.ToDouble(ModificaSeparatoreDecimale(responce(2)))
+        dataValues(0) = System.Convert.ToDouble(SeparatoriNumeri.ModificaSeparatoreDecimale(responce(0)))
+        dataValues(1) = System.Convert.ToDouble(SeparatoriNumeri.ModificaSeparatoreDecimale(responce(1)))
+        dataValues(2) = System.Convert.ToDouble(SeparatoriNumeri.ModificaSeparatoreDecimale(responce(2)))
 
         ' The bounds are strict: a crest factor exactly equal to crestMinAllowed or
         ' crestMaxAllowed fails.
         If dataValues(2) > crestMinAllowed And dataValues(2) < crestMaxAllowed Then
-            AggiungiRiga_TestConditions("NomCrestResult", -9.9999, "PASS")
+            GestioneDati.AggiungiRiga_TestConditions("NomCrestResult", -9.9999, "PASS")
             txtNomCrestResult.ForeColor = Color.FromArgb(52, 220, 65)
         Else
-            AggiungiRiga_TestConditions("NomCrestResult", -9.9999, "FAIL")
+            GestioneDati.AggiungiRiga_TestConditions("NomCrestResult", -9.9999, "FAIL")
             txtNomCrestResult.ForeColor = Color.Red
         End If
 
         ' The text is read back from TestConditions, so the box shows what was stored rather than
         ' the literal.
-        txtNomCrestResult.Text = SelezionaValore("TestConditions", "NomCrestResult")("ValoreStr").ToString
+        txtNomCrestResult.Text = GestioneDati.SelezionaValore("TestConditions", "NomCrestResult")("ValoreStr").ToString
 
         ' The limit is inclusive: a tempVthd of exactly 2 passes.
         If tempVthd <= 2 Then
-            AggiungiRiga_TestConditions("NomVResult", -9.9999, "PASS")
+            GestioneDati.AggiungiRiga_TestConditions("NomVResult", -9.9999, "PASS")
             txtNomVResult.ForeColor = Color.FromArgb(52, 220, 65)
         Else
-            AggiungiRiga_TestConditions("NomVResult", -9.9999, "FAIL")
+            GestioneDati.AggiungiRiga_TestConditions("NomVResult", -9.9999, "FAIL")
             txtNomVResult.ForeColor = Color.Red
         End If
 
-        txtNomVResult.Text = SelezionaValore("TestConditions", "NomVResult")("ValoreStr").ToString
+        txtNomVResult.Text = GestioneDati.SelezionaValore("TestConditions", "NomVResult")("ValoreStr").ToString
 
 
-        AggiungiRiga_TestConditions("tempVthd", tempVthd, sixFig(tempVthd))
-        AggiungiRiga_TestConditions("NomFrequency", dataValues(0), sixFig(dataValues(0)))
-        AggiungiRiga_TestConditions("NomVolt", dataValues(1), sixFig(dataValues(1)))
-        AggiungiRiga_TestConditions("NomCrestMeasured", dataValues(2), sixFig(dataValues(2)))
+        GestioneDati.AggiungiRiga_TestConditions("tempVthd", tempVthd, sixFig(tempVthd))
+        GestioneDati.AggiungiRiga_TestConditions("NomFrequency", dataValues(0), sixFig(dataValues(0)))
+        GestioneDati.AggiungiRiga_TestConditions("NomVolt", dataValues(1), sixFig(dataValues(1)))
+        GestioneDati.AggiungiRiga_TestConditions("NomCrestMeasured", dataValues(2), sixFig(dataValues(2)))
 
-        txtNomVMeasured.Text = SelezionaValore("TestConditions", "tempVthd")("ValoreStr").ToString
-        txtNomFrequency.Text = SelezionaValore("TestConditions", "NomFrequency")("ValoreStr").ToString
-        txtNomVolt.Text = SelezionaValore("TestConditions", "NomVolt")("ValoreStr").ToString
-        txtNomCrestMeasured.Text = SelezionaValore("TestConditions", "NomCrestMeasured")("ValoreStr").ToString
+        txtNomVMeasured.Text = GestioneDati.SelezionaValore("TestConditions", "tempVthd")("ValoreStr").ToString
+        txtNomFrequency.Text = GestioneDati.SelezionaValore("TestConditions", "NomFrequency")("ValoreStr").ToString
+        txtNomVolt.Text = GestioneDati.SelezionaValore("TestConditions", "NomVolt")("ValoreStr").ToString
+        txtNomCrestMeasured.Text = GestioneDati.SelezionaValore("TestConditions", "NomCrestMeasured")("ValoreStr").ToString
 
         btnNominal.Enabled = True
 
@@ -257,7 +258,7 @@ Partial Public Class frmMain
         count = test.ToString.Length
 
         ' The thousands separator is stripped, so 1000 becomes "1000.00" instead of "1,000.00".
-        sixFig = FormatNumber(number, 6 - count).Replace(ValoreSeparatoreMigliaia, "")
+        sixFig = FormatNumber(number, 6 - count).Replace(SeparatoriNumeri.ValoreSeparatoreMigliaia, "")
         ' Results shorter than seven characters are padded with trailing zeros up to seven.
         If count < 6 And sixFig.Length <= 7 Then
             For i = 1 To 7 - sixFig.Length

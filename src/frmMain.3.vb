@@ -33,17 +33,7 @@ Partial Public Class frmMain
                 ppaCom.SetInterfaceLan()
             End If
 
-            If ppaCom.IsLan = True Then
-                lblPort.Text = "IP Address:"
-                InterfaceBtn.Text = "Interface: LAN"
-                ipAddress.Visible = True
-                cboPort.Visible = False
-            Else
-                lblPort.Text = "Com Port:"
-                InterfaceBtn.Text = "Interface: USB"
-                ipAddress.Visible = False
-                cboPort.Visible = True
-            End If
+            ShowInterface()
 
             PassWord = My.Settings.UnlockCode
         Catch
@@ -85,6 +75,75 @@ Partial Public Class frmMain
 
     End Sub
 
+
+    Private Sub ShowInterface()
+        If ppaCom.IsLan = True Then
+            lblPort.Text = "IP Address:"
+            InterfaceBtn.Text = "Interface: LAN"
+            ipAddress.Visible = True
+            cboPort.Visible = False
+        Else
+            lblPort.Text = "Com Port:"
+            InterfaceBtn.Text = "Interface: USB"
+            ipAddress.Visible = False
+            cboPort.Visible = True
+        End If
+    End Sub
+
+    Private Sub InterfaceBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InterfaceBtn.Click
+        If ppaCom.IsLan = True Then
+            ppaCom.SetInterfaceUSB()
+        Else
+            ppaCom.SetInterfaceLan()
+        End If
+        ShowInterface()
+    End Sub
+
+    Private Sub btnSaveDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveDefault.Click
+        My.Settings.comPort = cboPort.Text
+        My.Settings.ip = ipAddress.Text
+        If ppaCom.IsLan = True Then
+            My.Settings.interf = ppacom.IF_LAN
+        Else
+            My.Settings.interf = ppacom.IF_USB
+        End If
+        My.Settings.Save()
+    End Sub
+
+    Private Sub ipAddress_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ipAddress.Leave
+        Dim words() As String = ipAddress.Text.Split("."c)
+        Dim value As Integer
+        ' Nothing typed yet: there is nothing to check.
+        If ipAddress.Text.Replace(".", "").Trim = "" Then Exit Sub
+        Dim valid As Boolean = (words.Length = 4)
+        For Each word In words
+            If Not Integer.TryParse(word, value) OrElse value < 0 OrElse value > 255 Then valid = False
+        Next
+        If Not valid Then MessageBox.Show("Invalid IP address entered")
+    End Sub
+
+    Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
+        MsgBox(Me.Text, MsgBoxStyle.Information)
+    End Sub
+
+    Private Sub TestMode_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtnNonCyclicModes.CheckedChanged, rbtnNonCyclicVaryingPowerModes.CheckedChanged, rbtnCyclicModes.CheckedChanged, rbtnLimitedDurationModes.CheckedChanged
+        If rbtnNonCyclicModes.Checked Then measureMode = MODE_NONCYCLIC
+        If rbtnNonCyclicVaryingPowerModes.Checked Then measureMode = MODE_VARYINGPOWER
+        If rbtnCyclicModes.Checked Then measureMode = MODE_CYCLIC
+        If rbtnLimitedDurationModes.Checked Then measureMode = MODE_LIMITED
+        lblTestCount.Visible = rbtnCyclicModes.Checked
+        txtTestCount.Visible = rbtnCyclicModes.Checked
+        lblMidPoint.Visible = rbtnCyclicModes.Checked
+        txtMidPoint.Visible = rbtnCyclicModes.Checked
+    End Sub
+
+    Private Sub cboTestPhase_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboTestPhase.SelectedIndexChanged
+        testPhase = cboTestPhase.SelectedIndex + 1
+    End Sub
+
+    Private Sub btnExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExport.Click
+        exportToExcel()
+    End Sub
 
     Private Sub btnGetDateTime_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetDateTime.Click
 
@@ -398,6 +457,51 @@ Partial Public Class frmMain
 
     End Sub
 
+    Public Structure LinearRegression
+        ''' <summary>Slope of the least-squares line, in W per hour.</summary>
+        Dim Gradient As Double
+    End Structure
+
+    ''' <summary>
+    ''' Least-squares line through the logged Power readings against Time in hours, leaving out
+    ''' the first skip readings.
+    ''' </summary>
+    Public Function Linear_Regression(ByVal skip As Integer, ByVal data As DataManagement) As LinearRegression
+        Dim times() As Double = data.SelezionaColonna("TestResults", "Time")
+        Dim powers() As Double = data.SelezionaColonna("TestResults", "Power")
+        Dim n As Integer = times.Length - skip
+        Dim sumX, sumY, sumXY, sumXX, hours As Double
+
+        For i = skip To times.Length - 1
+            hours = times(i) / 3600
+            sumX = sumX + hours
+            sumY = sumY + powers(i)
+            sumXY = sumXY + hours * powers(i)
+            sumXX = sumXX + hours * hours
+        Next
+        If n > 1 Then Linear_Regression.Gradient = (n * sumXY - sumX * sumY) / (n * sumXX - sumX * sumX)
+    End Function
+
+    ''' <summary>
+    ''' Averages of the logged Power readings in consecutive blocks of blockSize, from the first (a
+    ''' shorter last block is left out): the smallest when findMin is True, else the largest.
+    ''' </summary>
+    Public Function CalculateAllAverages(ByVal findMin As Boolean, ByVal blockSize As Integer, ByVal data As DataManagement) As Double
+        Dim powers() As Double = data.SelezionaColonna("TestResults", "Power")
+        Dim average As Double
+        If blockSize < 1 Then blockSize = 1
+
+        For first = 0 To powers.Length - blockSize Step blockSize
+            average = 0
+            For i = first To first + blockSize - 1
+                average = average + powers(i) / blockSize
+            Next
+            If first = 0 OrElse (findMin And average < CalculateAllAverages) OrElse (Not findMin And average > CalculateAllAverages) Then
+                CalculateAllAverages = average
+            End If
+        Next
+    End Function
+
     Private Sub testTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles testTimer.Tick
         Try
             ppaCom.WriteLine("MULTIL?")
@@ -447,18 +551,7 @@ Partial Public Class frmMain
         ' End of the countdown: the input controls are re-enabled and the frequency lock is
         ' released.
         If countMins = 0 And countSecs = 0 Then
-            countSecs = 0
-            countMins = 0
-            countTimer.Stop()
-            btnCountDown.Enabled = True
-            btnExport.Enabled = True
-            grpManual.Enabled = True
-            grpManual.Enabled = True
-            txtInterval.Enabled = True
-            txtCountMins.Enabled = True
-            txtCountSecs.Enabled = True
-            ppaCom.WriteLine("FQLOCK,OFF")
-
+            StopCountDown()
         End If
 
         runSecs = runSecs + intervalSecs
@@ -485,6 +578,25 @@ Partial Public Class frmMain
         txtCountMins.Text = countMins.ToString("D2")
         txtCountSecs.Text = countSecs.ToString("D2")
 
+    End Sub
+
+    Private Sub StopCountDown()
+        countSecs = 0
+        countMins = 0
+        countTimer.Stop()
+        btnCountDown.Enabled = True
+        btnExport.Enabled = True
+        grpManual.Enabled = True
+        grpManual.Enabled = True
+        txtInterval.Enabled = True
+        txtCountMins.Enabled = True
+        txtCountSecs.Enabled = True
+        ppaCom.WriteLine("FQLOCK,OFF")
+
+    End Sub
+
+    Private Sub btnStopCount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStopCount.Click
+        StopCountDown()
     End Sub
 
     Private Sub btnTestStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestStart.Click

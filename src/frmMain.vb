@@ -90,7 +90,9 @@ Partial Public Class frmMain
     ''' Blocks the calling thread for the given time; on the UI thread it also holds back both
     ''' timers and stops the form from repainting until it returns.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Long)
+    Private Sub Sleep(ByVal dwMilliseconds As Long)
+        Thread.Sleep(CInt(dwMilliseconds))
+    End Sub
 
     Dim currentDomain As AppDomain = AppDomain.CurrentDomain
     Const _UNLOCKED_ As Boolean = False
@@ -141,6 +143,14 @@ Partial Public Class frmMain
     Private lastPower As Double = 0
 
     Private typeReceived As Integer
+    ''' <summary>
+    ''' Hands an instrument reply to the routine that handles it, on the UI thread.
+    ''' </summary>
+    Delegate Sub StringSubPointer(ByVal buffer As String)
+    ''' <summary>
+    ''' Set when calcTest has asked again after a short reply, so a second one stops the test.
+    ''' </summary>
+    Private c As Boolean
 
     Private Interf As Integer                   ' Serial = 0, TCPIP = 1
 
