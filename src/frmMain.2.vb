@@ -26,7 +26,8 @@ Partial Public Class frmMain
 
         If ppaCom.IsLan Then
             comm = ipAddress.Text
-            If comm = "" Then
+            ' The masked box keeps its dots, so an empty address is one with nothing between them.
+            If comm.Replace(".", "").Trim = "" Then
                 MessageBox.Show("Please enter an IP Address")
                 Exit Sub
             End If

@@ -488,7 +488,7 @@ Partial Public Class frmMain
     ''' </summary>
     Public Function CalculateAllAverages(ByVal findMin As Boolean, ByVal blockSize As Integer, ByVal data As DataManagement) As Double
         Dim powers() As Double = data.SelezionaColonna("TestResults", "Power")
-        Dim average As Double
+        Dim average, result As Double
         If blockSize < 1 Then blockSize = 1
 
         For first = 0 To powers.Length - blockSize Step blockSize
@@ -496,10 +496,9 @@ Partial Public Class frmMain
             For i = first To first + blockSize - 1
                 average = average + powers(i) / blockSize
             Next
-            If first = 0 OrElse (findMin And average < CalculateAllAverages) OrElse (Not findMin And average > CalculateAllAverages) Then
-                CalculateAllAverages = average
-            End If
+            If first = 0 OrElse (findMin And average < result) OrElse (Not findMin And average > result) Then result = average
         Next
+        Return result
     End Function
 
     Private Sub testTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles testTimer.Tick

@@ -188,9 +188,11 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
 
         Private Shared Function ColumnNumber(ByVal letters As String) As Integer
+            Dim number As Integer = 0
             For Each letter In letters
-                ColumnNumber = ColumnNumber * 26 + Asc(letter) - Asc("A") + 1
+                number = number * 26 + Asc(letter) - Asc("A") + 1
             Next
+            Return number
         End Function
 
         ''' <summary>
