@@ -58,7 +58,7 @@ Public Class MeasureTests
                      form.btnTestStop.PerformClick()
                      Assert.True(form.btnTestStart.Enabled)
                  End Sub)
-            Assert.Equal("FQLOCK,OFF", analyser.Received.Last)
+            Pump(Function() analyser.Received.Last = "FQLOCK,OFF")
         End Using
     End Sub
 
