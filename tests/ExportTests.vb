@@ -40,7 +40,7 @@ Public Class ExportTests
                                        "Report!B35 = 230.1", "Report!B41 = 05:00",
                                        "Report!B44 = 0.504", "Report!C44 = 0.5", "Report!D44 = 0.504", "Report!E44 = UNSTABLE", "Report!E45 = PASS",
                                        "Report!B46 = 0.502", "Report!B48 = None Cyclic", "Report!A49 = Power Gradient", "Report!E49 = UNSTABLE",
-                                       "Log!A1 = Time (s)", "Log!A2 = 60", "Log!D2 = 0.5", "Log!E2 = 230.1", "Log!F2 = 0.0178", "Log!A6 = 300", "Log!D6 = 0.504",
+                                       "Log!A1 = Time (s)", "Log!A2 = 60", "Sheet4!B1 = Average Power (W)", "Sheet4!B3 = 0.5005", "  Series Average Power (W): X Sheet4!A2:A6, Y Sheet4!B2:B6", "Log!D2 = 0.5", "Log!E2 = 230.1", "Log!F2 = 0.0178", "Log!A6 = 300", "Log!D6 = 0.504",
                                        "Chart AveragePowerChart: Average Power - 0042 - 16/12/2026 - 10:30", "Chart AccumulatedPowerChart: Accumulated Power - 0042 - 16/12/2026 - 10:30",
                                        "Chart PowerChart: Power - 0042 - 16/12/2026 - 10:30", "Chart VrmsChart: Vrms - 0042 - 16/12/2026 - 10:30", "Chart ArmsChart: Arms - 0042 - 16/12/2026 - 10:30"}
                          Assert.Contains(cell, workbook)

@@ -202,10 +202,10 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property Value As Object
             Get
                 If Top = Bottom AndAlso Left = Right Then Return CellValue(Top, Left)
-                Dim values(Bottom - Top + 1, Right - Left + 1) As Object
+                Dim values = Array.CreateInstance(GetType(Object), {Bottom - Top + 1, Right - Left + 1}, {1, 1})
                 For row = Top To Bottom
                     For column = Left To Right
-                        values(row - Top + 1, column - Left + 1) = CellValue(row, column)
+                        values.SetValue(CellValue(row, column), row - Top + 1, column - Left + 1)
                     Next
                 Next
                 Return values
