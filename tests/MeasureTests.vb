@@ -2,11 +2,17 @@ Imports System.Reflection
 
 Public Class MeasureTests
     ''' <summary>Connects, reads the nominal conditions and starts a manual test in the given mode.</summary>
+    ''' <summary>Connects and reads the nominal conditions, then shows the Test tab.</summary>
+    Private Shared Function OnTestTab() As frmMain
+        OnTestTab = ConnectedMain()
+        ReadNominal(OnTestTab)
+        OnTestTab.tc.SelectedIndex = 2
+    End Function
+
+    ''' <summary>Starts a manual test in the given mode, at a minute between readings.</summary>
     Friend Shared Function StartManual(ByVal mode As Func(Of frmMain, RadioButton)) As frmMain
-        Dim form = ConnectedMain()
-        ReadNominal(form)
+        Dim form = OnTestTab()
         mode(form).Checked = True
-        form.tc.SelectedIndex = 2
         form.txtInterval.Text = "60"
         form.btnTestStart.PerformClick()
         Return form
@@ -114,9 +120,7 @@ Public Class MeasureTests
     Public Sub AutomaticTestChecksItsTimes()
         Using analyser As New Analyser(Powers(0.8))
             OnUi(Sub()
-                     Dim form = ConnectedMain()
-                     ReadNominal(form)
-                     form.tc.SelectedIndex = 2
+                     Dim form = OnTestTab()
                      For Each run In {({"15", "7"}, form.rbtnNonCyclicModes), ({"10", "60"}, form.rbtnNonCyclicModes), ({"30", "60"}, form.rbtnNonCyclicVaryingPowerModes), ({"5", "60"}, form.rbtnCyclicModes)}
                          run.Item2.Checked = True
                          form.txtCountMins.Text = run.Item1(0)
@@ -136,9 +140,7 @@ Public Class MeasureTests
     Public Sub AutomaticTestCountsDownToTheEndOrIsAborted()
         Using analyser As New Analyser(Powers(0.8))
             OnUi(Sub()
-                     Dim form = ConnectedMain()
-                     ReadNominal(form)
-                     form.tc.SelectedIndex = 2
+                     Dim form = OnTestTab()
                      form.rbtnLimitedDurationModes.Checked = True
                      form.txtCountMins.Text = "02"
                      form.txtInterval.Text = "60"
