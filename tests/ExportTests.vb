@@ -18,10 +18,7 @@ Public Class ExportTests
     Public Sub NonCyclicReportHoldsDetailsConditionsResultsLogAndCharts()
         Using analyser As New Analyser(MeasureTests.Powers(0.5, 0.501, 0.502, 0.503, 0.504))
             OnUi(Sub()
-                     Dim form = MeasureTests.StartManual(Function(f) f.rbtnNonCyclicModes)
-                     For i = 1 To 5
-                         Tick(form, "testTimer_Tick")
-                     Next
+                     Dim form = MeasureTests.RunManual(Function(f) f.rbtnNonCyclicModes, 5)
                      form.btnTestStop.PerformClick()
                      form.txtDeviceBrand.Text = "Acme"
                      form.txtDeviceSerial.Text = "0042"
@@ -54,10 +51,7 @@ Public Class ExportTests
     Public Sub VaryingPowerReportGivesTheBlockAverages()
         Using analyser As New Analyser(MeasureTests.Powers(1.0, 1.0, 1.0, 1.0, 1.1, 1.1))
             OnUi(Sub()
-                     Dim form = MeasureTests.StartManual(Function(f) f.rbtnNonCyclicVaryingPowerModes)
-                     For i = 1 To 6
-                         Tick(form, "testTimer_Tick")
-                     Next
+                     Dim form = MeasureTests.RunManual(Function(f) f.rbtnNonCyclicVaryingPowerModes, 6)
                      form.btnTestStop.PerformClick()
                      Dim workbook = Export(form)
                      Assert.Contains("Report!B48 = Varying Power", workbook)
@@ -72,10 +66,7 @@ Public Class ExportTests
     Public Sub CyclicReportAfterTwoRunsHoldsBothLogs()
         Using analyser As New Analyser(MeasureTests.Powers(2.0, 2.0, 2.0, 2.0, 1.9))
             OnUi(Sub()
-                     Dim form = MeasureTests.StartManual(Function(f) f.rbtnCyclicModes)
-                     For i = 1 To 4
-                         Tick(form, "testTimer_Tick")
-                     Next
+                     Dim form = MeasureTests.RunManual(Function(f) f.rbtnCyclicModes, 4)
                      form.btnTestStop.PerformClick()
                      form.btnTestStart.PerformClick()
                      Tick(form, "testTimer_Tick")

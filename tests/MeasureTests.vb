@@ -9,12 +9,15 @@ Public Class MeasureTests
         OnTestTab.tc.SelectedIndex = 2
     End Function
 
-    ''' <summary>Starts a manual test in the given mode, at a minute between readings.</summary>
-    Friend Shared Function StartManual(ByVal mode As Func(Of frmMain, RadioButton)) As frmMain
+    ''' <summary>Starts a manual test in the given mode and takes that many readings, a minute apart.</summary>
+    Friend Shared Function RunManual(ByVal mode As Func(Of frmMain, RadioButton), ByVal readings As Integer) As frmMain
         Dim form = OnTestTab()
         mode(form).Checked = True
         form.txtInterval.Text = "60"
         form.btnTestStart.PerformClick()
+        For i = 1 To readings
+            Tick(form, "testTimer_Tick")
+        Next
         Return form
     End Function
 
@@ -52,10 +55,7 @@ Public Class MeasureTests
     Public Sub NonCyclicTestShowsMonitorValuesAndGradient()
         Using analyser As New Analyser(Powers(0.5, 0.501, 0.502, 0.503, 0.504))
             OnUi(Sub()
-                     Dim form = StartManual(Function(f) f.rbtnNonCyclicModes)
-                     For i = 1 To 5
-                         Tick(form, "testTimer_Tick")
-                     Next
+                     Dim form = RunManual(Function(f) f.rbtnNonCyclicModes, 5)
                      Assert.Equal({"230.100", "0.01780", "50.0100", "50.0000", "4.10000"}, {form.txtTestVrms.Text, form.txtTestArms.Text, form.txtTestFreq.Text, form.txtTestFreqDuty.Text, form.txtTestPowerApp.Text})
                      Assert.Equal({"0.50200", "0.04183", "0.50400", "0.50000", "0.50400"}, {form.txtTestPowerAvg.Text, form.txtTestPowerAcc.Text, form.txtTestPowerPresent.Text, form.txtTestPowerMin.Text, form.txtTestPowerMax.Text})
                      Assert.Equal({"1.41400", "PASS"}, {form.txtTestCrestPresent.Text, form.txtTestCrestResult.Text})
@@ -72,10 +72,7 @@ Public Class MeasureTests
     Public Sub VaryingPowerTestComparesBlockAverages()
         Using analyser As New Analyser({Row(2.4), Row(2.4), Row(1.0), Row(1.0, 1.5), Row(1.0), Row(1.0), Row(1.1), Row(1.1)})
             OnUi(Sub()
-                     Dim form = StartManual(Function(f) f.rbtnNonCyclicVaryingPowerModes)
-                     For i = 1 To 6
-                         Tick(form, "testTimer_Tick")
-                     Next
+                     Dim form = RunManual(Function(f) f.rbtnNonCyclicVaryingPowerModes, 6)
                      Assert.Equal({"1.00000", "1.10000", "UNSTABLE"}, {form.txtMinAvgPower.Text, form.txtMaxAvgPower.Text, form.txtAvgResult.Text})
                      Assert.Equal({"1.50000", "FAIL"}, {form.txtTestCrestMax.Text, form.txtTestCrestResult.Text})
                  End Sub)
@@ -86,12 +83,9 @@ Public Class MeasureTests
     Public Sub CyclicTestGivesTheMidPointGradientAfterASecondRun()
         Using analyser As New Analyser(Powers(2.0, 2.0, 2.0, 2.0, 1.9))
             OnUi(Sub()
-                     Dim form = StartManual(Function(f) f.rbtnCyclicModes)
+                     Dim form = RunManual(Function(f) f.rbtnCyclicModes, 4)
                      Assert.True(form.txtTestCount.Visible And form.txtMidPoint.Visible)
                      Assert.Equal("1", form.txtTestCount.Text)
-                     For i = 1 To 4
-                         Tick(form, "testTimer_Tick")
-                     Next
                      form.btnTestStop.PerformClick()
                      form.btnTestStart.PerformClick()
                      Assert.Equal("2", form.txtTestCount.Text)
@@ -106,10 +100,7 @@ Public Class MeasureTests
     Public Sub LimitedDurationTestComparesWithTheThirtyMinuteReading()
         Using analyser As New Analyser(Powers(Enumerable.Repeat(0.8, 39).Concat({0.805}).ToArray))
             OnUi(Sub()
-                     Dim form = StartManual(Function(f) f.rbtnLimitedDurationModes)
-                     For i = 1 To 40
-                         Tick(form, "testTimer_Tick")
-                     Next
+                     Dim form = RunManual(Function(f) f.rbtnLimitedDurationModes, 40)
                      Assert.Equal({"0.8", "0.805", "STABLE"}, {form.txtMinAvgPower.Text, form.txtMaxAvgPower.Text, form.txtTestPowerResult.Text})
                      Assert.True(form.btnTestStart.Enabled)
                  End Sub)
