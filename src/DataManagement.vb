@@ -51,7 +51,7 @@ Public Class DataManagement
         Me.New()
 
         'Inizializzazione con copia da ODT
-        ds_ST = GestioneDati.GetDataSetClone
+        SetDataSet(GestioneDati.GetDataSetClone)
         ds_ST.AcceptChanges()
     End Sub
 
@@ -122,10 +122,10 @@ Public Class DataManagement
         tab_Temp = ds_ST.Tables(NomeTabella)
         If tab_Temp.Rows.Count > 0 Then
             ' Single quotes are doubled for the filter syntax, e.g. it's becomes 'it''s'. Only
-            ' TestConditions has a Nome column. If the table has rows but none matches,
-            ' rowArray(0) throws IndexOutOfRangeException.
+            ' TestConditions has a Nome column. If the table has rows but none matches, the
+            ' answer is Nothing, as for an empty table.
             rowArray = tab_Temp.Select("Nome = '" & Replace(NomeValore, "'", "''") & "'")
-            Riga = rowArray(0)
+            Riga = If(rowArray.Length > 0, rowArray(0), Nothing)
         Else
             Riga = Nothing
         End If
@@ -198,6 +198,8 @@ Public Class DataManagement
     'Funzioni per inizializzare il dataset
     Public Sub SetDataSet(ds As DataSet)
         ds_ST = ds
+        tab_TestConditions = ds_ST.Tables("TestConditions")
+        tab_TestResults = ds_ST.Tables("TestResults")
     End Sub
 
 End Class

@@ -59,5 +59,13 @@ Public Class RulesTests
         data.AggiungiRiga_TestResults(60, 1, 1, 1, 230, 0.01)
         data.AggiungiRiga_TestResults(60, 2, 2, 2, 230, 0.01)
         Assert.Equal({1.0}, data.SelezionaColonna("TestResults", "Power"))
+        Assert.Null(data.SelezionaValore("TestConditions", "TestCrestResult"))
+        ' A copy takes new rows into its own tables and leaves the original as it was.
+        Dim copy As New DataManagement(data)
+        copy.AggiungiRiga_TestConditions("TestPowerResult", -9.9999, "STABLE")
+        copy.AggiungiRiga_TestResults(120, 2, 2, 2, 230, 0.01)
+        Assert.Equal({"STABLE", "UNSTABLE"}, {copy.SelezionaValore("TestConditions", "TestPowerResult")("ValoreStr"), data.SelezionaValore("TestConditions", "TestPowerResult")("ValoreStr")})
+        Assert.Equal({1.0, 2.0}, copy.SelezionaColonna("TestResults", "Power"))
+        Assert.Equal({1.0}, data.SelezionaColonna("TestResults", "Power"))
     End Sub
 End Class
