@@ -82,6 +82,7 @@ Public Class ppacom
             Dim isnum As Boolean
             Dim i As Integer = 0
 
+            If words.Length <> 4 Then Return ERR_INVALID_IPADDRESS
             For Each word In words
                 isnum = Integer.TryParse(word, ip(i))
                 If (isnum = False) Or (ip(i) < 0) Or (ip(i) > 255) Then
@@ -124,7 +125,7 @@ Public Class ppacom
 
             Catch
                 MsgBox("An error has occured")
-
+                Return ERR_PORT_FAILURE
             End Try
 
             Return ERR_SUCCESS
