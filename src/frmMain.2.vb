@@ -65,33 +65,37 @@ Partial Public Class frmMain
         End If
     End Sub
     ''' <summary>
-    ''' ReadLine runs here, on the thread that raises the event. Only the handling of the line is
-    ''' passed to the UI thread through BeginInvoke.
+    ''' ReadLine runs here, on the thread that raises the event. The handling of the line is passed
+    ''' to the UI thread through BeginInvoke, and that of a failed read through Invoke.
     ''' </summary>
     Private Sub DataReceived() Handles ppaCom.DataReceived
-        Select Case typeReceived
-            Case clsSTD.Requests.CHECKCONNECTSTA
-                BeginInvoke(New StringSubPointer(AddressOf checkConnection), ppaCom.ReadLine())
-            Case clsSTD.Requests.INSTRUMENTIDENTITY
-                BeginInvoke(New StringSubPointer(AddressOf instrumentDetails), ppaCom.ReadLine())
-            Case clsSTD.Requests.CONTINUOUSMEASUREMENT
-                BeginInvoke(New StringSubPointer(AddressOf setNominalVthd), ppaCom.ReadLine())
-            Case clsSTD.Requests.CONTINUOUSCALCMSUREMENT
-                BeginInvoke(New StringSubPointer(AddressOf setNominalVFreqCrest), ppaCom.ReadLine())
-            Case clsSTD.Requests.GETPOWERMEAS
-                ' Only a failed ReadLine is caught. An exception inside calcTest happens later, on
-                ' the UI thread, outside this Try.
-                Try
-                    BeginInvoke(New StringSubPointer(AddressOf calcTest), ppaCom.ReadLine())
-                Catch timeoutEx As System.TimeoutException
-                    btnTestStop.PerformClick()
-                    countTimer.Stop()
-                    MsgBox("Reading from instrument timed out, Communication with the instrument may have been interupted")
-                Catch ex As Exception
-                    MsgBox("Unable to read data")
+        Try
+            Select Case typeReceived
+                Case clsSTD.Requests.CHECKCONNECTSTA
+                    BeginInvoke(New StringSubPointer(AddressOf checkConnection), ppaCom.ReadLine())
+                Case clsSTD.Requests.INSTRUMENTIDENTITY
+                    BeginInvoke(New StringSubPointer(AddressOf instrumentDetails), ppaCom.ReadLine())
+                Case clsSTD.Requests.CONTINUOUSMEASUREMENT
+                    BeginInvoke(New StringSubPointer(AddressOf setNominalVthd), ppaCom.ReadLine())
+                Case clsSTD.Requests.CONTINUOUSCALCMSUREMENT
+                    BeginInvoke(New StringSubPointer(AddressOf setNominalVFreqCrest), ppaCom.ReadLine())
+                Case clsSTD.Requests.GETPOWERMEAS
+                    ' Only a failed ReadLine is caught. An exception inside calcTest happens later, on
+                    ' the UI thread, outside this Try.
+                    Try
+                        BeginInvoke(New StringSubPointer(AddressOf calcTest), ppaCom.ReadLine())
+                    Catch timeoutEx As System.TimeoutException
+                        Invoke(New MethodInvoker(AddressOf btnTestStop.PerformClick))
+                        Invoke(New MethodInvoker(AddressOf countTimer.Stop))
+                        Invoke(New MethodInvoker(Sub() MsgBox("Reading from instrument timed out, Communication with the instrument may have been interupted")))
+                    Catch ex As Exception
+                        Invoke(New MethodInvoker(Sub() MsgBox("Unable to read data")))
 
-                End Try
-        End Select
+                    End Try
+            End Select
+        Catch ex As Exception
+            Invoke(New MethodInvoker(Sub() MsgBox("Unable to read data")))
+        End Try
     End Sub
     Private Sub checkConnection(ByVal buffer As String)
         Dim responce() As String = buffer.Split(","c)

@@ -47,6 +47,8 @@ Module Bench
     End Sub
 
     Private Sub RunUi()
+        ' As under a debugger: a control touched from another thread throws.
+        Control.CheckForIllegalCrossThreadCalls = True
         Dim answer As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler answer.Tick, AddressOf AnswerDialogs
         answer.Start()
@@ -114,6 +116,24 @@ Module Bench
         GetType(frmMain).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {Nothing, EventArgs.Empty})
         Pump(Function() form.GestioneDati.NumeroRighe("TestResults") > logged)
     End Sub
+
+    ''' <summary>
+    ''' Raises the instrument link's DataReceived on a thread of its own, as the serial port does
+    ''' for a reply that never ends, and gives back what the handler threw.
+    ''' </summary>
+    Public Function ReplyNeverEnds(ByVal form As frmMain) As Exception
+        Dim failure As Exception = Nothing
+        Dim raiser As New Thread(Sub()
+                                     Try
+                                         GetType(frmMain).GetMethod("DataReceived", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing)
+                                     Catch ex As TargetInvocationException
+                                         failure = ex.InnerException
+                                     End Try
+                                 End Sub)
+        raiser.Start()
+        Pump(Function() Not raiser.IsAlive)
+        Return failure
+    End Function
 
     ''' <summary>A reading in the stand-in's columns: frequency, W, VA, Vrms, Arms, crest factor, 37, Vthd.</summary>
     Public Function Row(ByVal power As Double, Optional ByVal crest As Double = 1.414, Optional ByVal vthd As Double = 1.2) As String

@@ -4,6 +4,8 @@ Public Class LanTests
         Using analyser As New Analyser(Row(2.4))
             OnUi(Sub()
                      Dim form = ConnectedMain()
+                     Assert.Null(ReplyNeverEnds(form))
+                     Assert.Contains("Unable to read data", Messages)
                      Assert.False(form.cboPort.Visible Or form.lblPort.Visible Or form.ipAddress.Visible)
                      Assert.True(form.btnExport.Visible)
                      Assert.False(form.InterfaceBtn.Enabled Or form.btnConnect.Enabled)
@@ -25,7 +27,13 @@ Public Class LanTests
                      form.ipAddress.Text = address
                      form.openPPAComms()
                  Next
-                 Assert.Equal({"Please enter an IP Address", "Invalid IP address entered", "Unable to connect to selected comport/ip"}, Messages)
+                 Assert.Equal(ppacom.ERR_INVALID_IPADDRESS, form.ppaCom.Open("127.0.0.1.1"))
+                 ' A port that was listed at the start but is gone by now.
+                 form.InterfaceBtn.PerformClick()
+                 form.cboPort.Items.Add("/dev/ttyGONE")
+                 form.cboPort.SelectedItem = "/dev/ttyGONE"
+                 form.openPPAComms()
+                 Assert.Equal({"Please enter an IP Address", "Invalid IP address entered", "Unable to connect to selected comport/ip", "An error has occured", "Unable to connect to selected comport/ip"}, Messages)
              End Sub)
     End Sub
 
