@@ -190,14 +190,16 @@ Partial Public Class frmMain
 
         strings = buffer.Split(","c)
         ' A reply with fewer than seven fields is re-requested once. A second short reply in a row
-        ' stops the countdown and reports a failure. The flag c is cleared as soon as a full reply
-        ' arrives.
+        ' stops the test or the countdown and reports a failure. The flag c is cleared as soon as a
+        ' full reply arrives, or when the test is stopped.
         If strings.GetLength(0) < 7 Then
             If c = False Then
                 c = True
                 ppaCom.WriteLine("MULTIL?")
                 Exit Sub
             End If
+            c = False
+            testTimer.Stop()
             countTimer.Stop()
             MsgBox("Communications with the instrument have failed, stopping the test")
 
@@ -505,8 +507,8 @@ Partial Public Class frmMain
         Try
             ppaCom.WriteLine("MULTIL?")
         Catch ex As TimeoutException
-            btnStopCount.PerformClick()
-            countTimer.Stop()
+            btnTestStop.PerformClick()
+            testTimer.Stop()
             MsgBox("Writing to the instrument timed out, Communications with the instrument may have been interupted")
 
         Catch
@@ -530,7 +532,7 @@ Partial Public Class frmMain
         Try
             ppaCom.WriteLine("MULTIL?")
         Catch ex As TimeoutException
-            btnTestStop.PerformClick()
+            btnStopCount.PerformClick()
             countTimer.Stop()
             MsgBox("Writing to the instrument timed out, Communications with the instrument may have been interupted")
 
@@ -657,6 +659,10 @@ Partial Public Class frmMain
         txtTestMins.Text = "00"
         txtTestSecs.Text = "00"
 
+        ' As in btnCountDown, an empty, non-numeric or zero interval falls back to 1 s.
+        If Not IsNumeric(txtInterval.Text) OrElse Convert.ToUInt16(txtInterval.Text) <= 0 Then
+            txtInterval.Text = "1"
+        End If
         intervalSecs = Convert.ToInt16(txtInterval.Text)
         powerFail = False
         crestFail = False
@@ -703,8 +709,9 @@ Partial Public Class frmMain
         If txtCountMins.Text = "" Then
             txtCountMins.Text = "00"
         End If
-        ' An empty or zero interval falls back to 1 s, so the Mod below never divides by zero.
-        If txtInterval.Text = "" OrElse Convert.ToUInt16(txtInterval.Text) <= 0 Then
+        ' An empty, non-numeric or zero interval falls back to 1 s, so the Mod below never divides
+        ' by zero.
+        If Not IsNumeric(txtInterval.Text) OrElse Convert.ToUInt16(txtInterval.Text) <= 0 Then
             txtInterval.Text = "1"
         End If
 

@@ -63,6 +63,11 @@ Public Class MeasureTests
                      Assert.Equal("05:00", form.txtTestMins.Text & ":" & form.txtTestSecs.Text)
                      form.btnTestStop.PerformClick()
                      Assert.True(form.btnTestStart.Enabled)
+                     ' An interval left empty falls back to 1 s.
+                     form.txtInterval.Text = ""
+                     form.btnTestStart.PerformClick()
+                     Assert.Equal("1", form.txtInterval.Text)
+                     form.btnTestStop.PerformClick()
                  End Sub)
             Pump(Function() analyser.Received.Last = "FQLOCK,OFF")
         End Using
@@ -75,6 +80,9 @@ Public Class MeasureTests
                      Dim form = RunManual(Function(f) f.rbtnNonCyclicVaryingPowerModes, 6)
                      Assert.Equal({"1.00000", "1.10000", "UNSTABLE"}, {form.txtMinAvgPower.Text, form.txtMaxAvgPower.Text, form.txtAvgResult.Text})
                      Assert.Equal({"1.50000", "FAIL"}, {form.txtTestCrestMax.Text, form.txtTestCrestResult.Text})
+                     Assert.Null(ReplyNeverEnds(form))
+                     Assert.True(form.btnTestStart.Enabled)
+                     Assert.Contains("Reading from instrument timed out, Communication with the instrument may have been interupted", Messages)
                  End Sub)
         End Using
     End Sub
@@ -112,13 +120,14 @@ Public Class MeasureTests
         Using analyser As New Analyser(Powers(0.8))
             OnUi(Sub()
                      Dim form = OnTestTab()
-                     For Each run In {({"15", "7"}, form.rbtnNonCyclicModes), ({"10", "60"}, form.rbtnNonCyclicModes), ({"30", "60"}, form.rbtnNonCyclicVaryingPowerModes), ({"5", "60"}, form.rbtnCyclicModes)}
+                     For Each run In {({"15", "7"}, form.rbtnNonCyclicModes), ({"10", "60"}, form.rbtnNonCyclicModes), ({"10", "x"}, form.rbtnNonCyclicModes), ({"30", "60"}, form.rbtnNonCyclicVaryingPowerModes), ({"5", "60"}, form.rbtnCyclicModes)}
                          run.Item2.Checked = True
                          form.txtCountMins.Text = run.Item1(0)
                          form.txtInterval.Text = run.Item1(1)
                          form.btnCountDown.PerformClick()
                      Next
                      Assert.Equal({"Interval time doesnt match test time",
+                                   "The Test time must be at least 15 minutes while performing a Non Cyclic test",
                                    "The Test time must be at least 15 minutes while performing a Non Cyclic test",
                                    "The Test time must be at least 60 minutes while performing a Varying Power test",
                                    "The Test time must be at least 10 minutes while performing a Cyclic test"}, Messages.Skip(1))
