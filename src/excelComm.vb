@@ -973,15 +973,15 @@ Module excelComm
                 ' previousTable is re-read from PreviousData on every pass. Only column index 1
                 ' (Average Power) is summed. If the table comes back as Nothing, that row adds
                 ' nothing but is still counted in the division below.
-                For rowIndex = 0 To previousDatasize - 1
+                For rowIndex = 0 To previousDatasize
                     previousTable = PreviousData.SelezionaTabella("TestResults")
                     If previousTable IsNot Nothing Then
                         previousAvg += previousTable(rowIndex, 1)
                     End If
                 Next
-                ' This is Double division, so a zero row count gives NaN here instead of an
-                ' exception.
-                previousAvg /= previousDatasize
+                ' previousDatasize is the last row's index, so the row count is one more. This is
+                ' Double division, so a zero row count gives NaN here instead of an exception.
+                previousAvg /= previousDatasize + 1
                 ' Converts the previous log's row count to seconds so it has the same unit as
                 ' currentSecs. For example, 1080 rows at intervalSecs 10 gives 10800 s.
                 previousDatasize = previousDatasize * frmMain.intervalSecs
@@ -1176,6 +1176,8 @@ Module excelComm
             End If
 
         Catch ex As Exception
+            ' Excel started for the export but not yet shown to the user is closed again.
+            If appExcel IsNot Nothing AndAlso Not appExcel.Visible Then appExcel.Quit()
             MsgBox("Export to .xls error.", MsgBoxStyle.Critical, "Error")
         End Try
 

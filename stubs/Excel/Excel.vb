@@ -65,6 +65,11 @@ Namespace Microsoft.Office.Interop.Excel
                 End If
             End Set
         End Property
+
+        ''' <summary>Closes the workbooks unsaved, as Excel does when it quits.</summary>
+        Public Sub Quit()
+            Workbooks.Clear()
+        End Sub
     End Class
 
     Public Class Workbooks
