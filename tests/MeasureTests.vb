@@ -53,7 +53,7 @@ Public Class MeasureTests
 
     <Fact>
     Public Sub NonCyclicTestShowsMonitorValuesAndGradient()
-        Using analyser As New Analyser(Powers(0.5, 0.501, 0.502, 0.503, 0.504))
+        Using analyser As New Analyser(Powers(0.5, 0.501, 0.502, 0.503, 0.504).Concat({"50.01,0.5", "50.01,0.5"}).ToArray)
             OnUi(Sub()
                      Dim form = RunManual(Function(f) f.rbtnNonCyclicModes, 5)
                      Assert.Equal({"230.100", "0.01780", "50.0100", "50.0000", "4.10000"}, {form.txtTestVrms.Text, form.txtTestArms.Text, form.txtTestFreq.Text, form.txtTestFreqDuty.Text, form.txtTestPowerApp.Text})
@@ -61,6 +61,10 @@ Public Class MeasureTests
                      Assert.Equal({"1.41400", "PASS"}, {form.txtTestCrestPresent.Text, form.txtTestCrestResult.Text})
                      Assert.Equal({"0.06000", "UNSTABLE"}, {form.txtPowerGradient.Text, form.txtTestPowerResult.Text})
                      Assert.Equal("05:00", form.txtTestMins.Text & ":" & form.txtTestSecs.Text)
+                     ' A reply cut short is asked for again; a second one stops the test.
+                     GetType(frmMain).GetMethod("testTimer_Tick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {Nothing, EventArgs.Empty})
+                     Pump(Function() Messages.Contains("Communications with the instrument have failed, stopping the test"))
+                     Assert.False(CType(GetType(frmMain).GetProperty("testTimer", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), Timer).Enabled)
                      form.btnTestStop.PerformClick()
                      Assert.True(form.btnTestStart.Enabled)
                      ' An interval left empty falls back to 1 s.

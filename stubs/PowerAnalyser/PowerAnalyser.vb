@@ -2,7 +2,8 @@
 ' and answers from a readings file, so that the program's LAN path runs over a real TCP link.
 '   mono PowerAnalyser.exe [readings file] [port]      (defaults: readings.txt, LanPort.PORT)
 ' Readings file: line 1, the answer to *IDN?; line 2, the measurement code of each column; each
-' further line, one reading with a value per column ('.' as the decimal point).
+' further line, one reading with a value per column ('.' as the decimal point); a shorter line
+' answers only the values it has, as a reply cut short.
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
@@ -42,7 +43,7 @@ Module PowerAnalyser
                                 End If
                             Case "MULTIL?"
                                 Dim reading = readings(current)
-                                writer.WriteLine(String.Join(",", items.Values.Select(Function(code) If(codes.Contains(code), reading(codes.IndexOf(code)), ""))))
+                                writer.WriteLine(String.Join(",", items.Values.Where(Function(code) codes.IndexOf(code) < reading.Length).Select(Function(code) If(codes.Contains(code), reading(codes.IndexOf(code)), ""))))
                                 If current < readings.Length - 1 Then current += 1
                         End Select
                         command = reader.ReadLine()
