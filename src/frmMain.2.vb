@@ -86,6 +86,7 @@ Partial Public Class frmMain
                         BeginInvoke(New StringSubPointer(AddressOf calcTest), ppaCom.ReadLine())
                     Catch timeoutEx As System.TimeoutException
                         Invoke(New MethodInvoker(AddressOf btnTestStop.PerformClick))
+                        Invoke(New MethodInvoker(AddressOf btnStopCount.PerformClick))
                         Invoke(New MethodInvoker(AddressOf countTimer.Stop))
                         Invoke(New MethodInvoker(Sub() MsgBox("Reading from instrument timed out, Communication with the instrument may have been interupted")))
                     Catch ex As Exception

@@ -161,8 +161,13 @@ Public Class MeasureTests
                      Tick(form, "countTimer_Tick")
                      form.btnStopCount.PerformClick()
                      Assert.True(form.btnCountDown.Enabled And form.grpManual.Enabled And form.btnExport.Enabled And form.txtCountMins.Enabled)
+
+                     ' A reply that never ends aborts the countdown.
+                     form.btnCountDown.PerformClick()
+                     Assert.Null(ReplyNeverEnds(form))
+                     Assert.True(form.btnCountDown.Enabled And form.grpManual.Enabled)
                  End Sub)
-            Pump(Function() analyser.Received.Count(Function(c) c = "FQLOCK,OFF") = 2)
+            Pump(Function() analyser.Received.Count(Function(c) c = "FQLOCK,OFF") = 3)
         End Using
     End Sub
 End Class
