@@ -6,9 +6,9 @@ Public Class ppacom
     Public WithEvents ppaComPort As New SerialPort
     Public WithEvents ppaLanPort As New LanPort
     ''' <summary>
-    ''' 1 equals IF_USB, so the serial port path is used until SetInterfaceLan is called.
+    ''' The serial port path is used until SetInterfaceLan is called.
     ''' </summary>
-    Private interf As Integer = 1 'Default Interface is RS232
+    Private interf As Integer = IF_USB 'Default Interface is RS232
 
     Public Const IF_LAN = 0
     Public Const IF_USB = 1
@@ -29,7 +29,7 @@ Public Class ppacom
     Public Event DataReceived As DataReceivedEventHandler
 
     Function IsLan() As Boolean
-        If interf = 0 Then
+        If interf = IF_LAN Then
             Return True
         Else : Return False
         End If

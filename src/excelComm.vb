@@ -157,8 +157,8 @@ Module excelComm
 
             ' measureMode is re-read from frmMain at each branch. LogCopy, the *Pr sheets and
             ' strtLgth are only assigned here, so every later use of them assumes the mode is
-            ' still 2.
-            If frmMain.measureMode = 2 Then
+            ' still cyclic.
+            If frmMain.measureMode = frmMain.MODE_CYCLIC Then
 
                 LogCopy = xlWb.Worksheets.Add()
                 LogCopy.Name = "Log 2"
@@ -245,7 +245,7 @@ Module excelComm
             xlWsArmsReportChart.Range("A1", "A" & righeTotali + 2).Value = LogSheet.Range("A1", "A" & righeTotali + 2).Value
             xlWsArmsReportChart.Range("B1", "B" & righeTotali + 2).Value = LogSheet.Range("F1", "F" & righeTotali + 2).Value
 
-            If frmMain.measureMode = 2 Then
+            If frmMain.measureMode = frmMain.MODE_CYCLIC Then
                 xlWsAvgPowerChartPr.Range("A1", "A" & strtLgth + 2).Value = LogCopy.Range("A1", "A" & strtLgth + 2).Value
                 xlWsAvgPowerChartPr.Range("B1", "B" & strtLgth + 2).Value = LogCopy.Range("B1", "B" & strtLgth + 2).Value
                 xlWsAccPowerChartPr.Range("A1", "A" & strtLgth + 2).Value = LogCopy.Range("A1", "A" & strtLgth + 2).Value
@@ -269,7 +269,7 @@ Module excelComm
             ' fields.
             UsrDefaultFile = " - " & frmMain.txtDeviceSerial.Text & " - " & frmMain.txtTestDate.Text & " - " & frmMain.txtTestTime.Text
 
-            If frmMain.measureMode = 2 Then
+            If frmMain.measureMode = frmMain.MODE_CYCLIC Then
                 With xlChtAveragePower
                     ' Fixed chart sheet names are safe only because the workbook is new. A name
                     ' already in use would throw.
@@ -336,7 +336,7 @@ Module excelComm
             xlChtRef2.Item(Excel.XlAxisType.xlValue, Excel.XlAxisGroup.xlPrimary).HasMinorGridlines = True
             xlChtRef2.Item(Excel.XlAxisType.xlValue, Excel.XlAxisGroup.xlPrimary).AxisTitle.Characters.Text = "Average Power (W)"
 
-            If frmMain.measureMode = 2 Then
+            If frmMain.measureMode = frmMain.MODE_CYCLIC Then
                 With xlChtAccumulatedPower
                     .Name = "AccumulatedPowerChart"
                     .ChartType = Excel.XlChartType.xlXYScatterLines
@@ -392,7 +392,7 @@ Module excelComm
             xlChtRef2.Item(Excel.XlAxisType.xlValue, Excel.XlAxisGroup.xlPrimary).AxisTitle.Characters.Text = "Accumulated Power (Whr)"
 
             'grafici singoli
-            If frmMain.measureMode = 2 Then
+            If frmMain.measureMode = frmMain.MODE_CYCLIC Then
                 With xlChtPower
                     .Name = "PowerChart"
                     .ChartType = Excel.XlChartType.xlXYScatterLines
@@ -450,7 +450,7 @@ Module excelComm
             xlChtRef2.Item(Excel.XlAxisType.xlValue, Excel.XlAxisGroup.xlPrimary).AxisTitle.Characters.Text = "Power(W)"
 
             'grafico Vrms
-            If frmMain.measureMode = 2 Then
+            If frmMain.measureMode = frmMain.MODE_CYCLIC Then
                 With xlChtVrms
                     .Name = "VrmsChart"
                     .ChartType = Excel.XlChartType.xlXYScatterLines
@@ -505,7 +505,7 @@ Module excelComm
             xlChtRef2.Item(Excel.XlAxisType.xlValue, Excel.XlAxisGroup.xlPrimary).AxisTitle.Characters.Text = "Vrms (V)"
 
             'grafico Arms
-            If frmMain.measureMode = 2 Then
+            If frmMain.measureMode = frmMain.MODE_CYCLIC Then
                 With xlChtArmsChart
                     .Name = "ArmsChart"
                     .ChartType = Excel.XlChartType.xlXYScatterLines
@@ -875,7 +875,7 @@ Module excelComm
             'scrive la measurement mode
             xlWsReport.Range("A48").Value = "Measurement Mode"
 
-            If frmMain.measureMode = 0 Then
+            If frmMain.measureMode = frmMain.MODE_NONCYCLIC Then
 
                 xlWsReport.Range("B48").Value = "None Cyclic"
 
@@ -923,7 +923,7 @@ Module excelComm
                     .Borders.Weight = 2
                 End With
 
-            ElseIf frmMain.measureMode = 1 Then
+            ElseIf frmMain.measureMode = frmMain.MODE_VARYINGPOWER Then
 
                 xlWsReport.Range("B48").Value = "Varying Power"
 
@@ -955,7 +955,7 @@ Module excelComm
                     .Borders.Weight = 2
                 End With
 
-            ElseIf frmMain.measureMode = 2 Then
+            ElseIf frmMain.measureMode = frmMain.MODE_CYCLIC Then
 
                 xlWsReport.Range("B48").Value = "Cyclic"
 
@@ -1026,7 +1026,7 @@ Module excelComm
                 End With
 
             Else
-                ' Modes other than 0 to 2 write nothing in row 49.
+                ' The limited-duration mode writes nothing in row 49.
                 xlWsReport.Range("B48").Value = "Limited Duration"
             End If
 

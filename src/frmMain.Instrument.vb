@@ -43,14 +43,14 @@ Partial Public Class frmMain
         Dim Alert As String = ""
         ' Open returns 0 on success. Codes that are not listed fall through to the generic
         ' message.
-        If resp <> 0 Then
-            If resp = -5 Then
+        If resp <> ppacom.ERR_SUCCESS Then
+            If resp = ppacom.ERR_INVALID_IPADDRESS Then
                 Alert = "Invalid IP address entered"
-            ElseIf resp = -4 Then
+            ElseIf resp = ppacom.ERR_TIMEOUT Then
                 Alert = "Connect to instrument timed out"
-            ElseIf resp = -1 Then
+            ElseIf resp = ppacom.ERR_PORT_FAILURE Then
                 Alert = "Unable to connect to selected comport/ip"
-            ElseIf resp = -7 Then
+            ElseIf resp = ppacom.ERR_VALIDATION_FAIL Then
                 Alert = "Connection verification failed" & vbNewLine & vbNewLine & "Please try connecting again"
             Else
                 Alert = "Unable to connect to instrument"

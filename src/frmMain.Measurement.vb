@@ -27,7 +27,7 @@ Partial Public Class frmMain
             cboPort.SelectedItem = My.Settings.comPort
             ipAddress.Text = My.Settings.ip
             ' The interface has to be chosen before IsLan is read below.
-            If My.Settings.interf = 1 Then
+            If My.Settings.interf = ppacom.IF_USB Then
                 ppaCom.SetInterfaceUSB()
             Else
                 ppaCom.SetInterfaceLan()
@@ -57,7 +57,7 @@ Partial Public Class frmMain
         txtCountSecs.Text = "00"
         txtTestMins.Text = "00"
         txtTestSecs.Text = "00"
-        measureMode = 0
+        measureMode = MODE_NONCYCLIC
 
         ' The form is unlocked only when check_unlock_str returns 0 for the stored code.
         If Unlocked = True Or check_unlock_str(PassWord) = 0 Then
@@ -155,7 +155,7 @@ Partial Public Class frmMain
 
     Private Sub btnInstrumentDetails_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInstrumentDetails.Click
 
-        typeReceived = 2
+        typeReceived = clsSTD.Requests.INSTRUMENTIDENTITY
         ppaCom.WriteLine("*IDN?")
 
     End Sub
@@ -168,7 +168,7 @@ Partial Public Class frmMain
         txtNomCrestMeasured.Text = "Testing..."
         btnNominal.Enabled = False
         tc.Enabled = False
-        typeReceived = 3
+        typeReceived = clsSTD.Requests.CONTINUOUSMEASUREMENT
 
         ppaCom.WriteLine("RESOLU,HIGH")
         ppaCom.WriteLine("HARMON,THDS,3,13")
@@ -246,7 +246,7 @@ Partial Public Class frmMain
         'Check Power Draw
         Dim slope As Double = 0
 
-        If measureMode = 0 Then
+        If measureMode = MODE_NONCYCLIC Then
             If runMins >= 15 Then validTest = True
             powerFail = False
 
@@ -279,7 +279,7 @@ Partial Public Class frmMain
                     End If
                 End If
             End If
-        ElseIf measureMode = 1 Then
+        ElseIf measureMode = MODE_VARYINGPOWER Then
             If runMins >= 60 Then validTest = True
             If numTest > 3 Then
                 Dim minAvg As Double
@@ -299,7 +299,7 @@ Partial Public Class frmMain
                     txtAvgResult.Text = "STABLE"
                 End If
             End If
-        ElseIf measureMode = 2 Then
+        ElseIf measureMode = MODE_CYCLIC Then
 
             ' This is if its a Cyclic Standby test work out average and notificaiton is > 1% of max. power
 
@@ -311,7 +311,7 @@ Partial Public Class frmMain
             ' currAvg and prevAvg are Static, so they survive between calls and between tests.
             ' Status 1 stores the average of this run in currAvg, and status 2 compares it with
             ' the later run.
-            If CyclicTestStatus = 2 Then 'if we have already set the current average i.e. we have loaded a second file
+            If CyclicTestStatus = CYCLIC_TWOTEST Then 'if we have already set the current average i.e. we have loaded a second file
 
                 ' These total seconds are calculated to get the gradient of the plot
                 Dim totalSecsPrev As Integer = PreviousData.NumeroRighe("TestResults") * intervalSecs
@@ -345,7 +345,7 @@ Partial Public Class frmMain
                         txtMidPoint.ForeColor = Color.FromArgb(52, 220, 65)
                     End If
                 End If
-            ElseIf CyclicTestStatus = 1 Then
+            ElseIf CyclicTestStatus = CYCLIC_ONETEST Then
                 currAvg = avgPower / numTest
             End If
 
@@ -392,7 +392,7 @@ Partial Public Class frmMain
             txtTestPowerPresent.ForeColor = Color.Black
             txtTestPowerAvg.ForeColor = Color.Blue
             ' An unstable Non Cyclic test is stopped automatically after 180 minutes.
-            If measureMode = 0 And runMins = 180 Then
+            If measureMode = MODE_NONCYCLIC And runMins = 180 Then
                 btnTestStop.PerformClick()
                 MsgBox("The DUT was unable to stabalize after 3 hours of testing." & vbNewLine & "As defined in the standard the test has been stopped, Export to .xls to see the log data")
 
@@ -403,9 +403,9 @@ Partial Public Class frmMain
             txtTestPowerPresent.ForeColor = Color.FromArgb(52, 220, 65)
 
             txtTestPowerAvg.ForeColor = Color.Black
-            ' In mode 3, powerFail is reset and set only at the 10-minute comparisons. So a stable
+            ' In limited-duration mode, powerFail is reset and set only at the 10-minute comparisons. So a stable
             ' result at 40 minutes means the first comparison passed.
-            If (measureMode = 0 And runMins >= 15) Or (measureMode = 3 And runMins >= 40) Then
+            If (measureMode = MODE_NONCYCLIC And runMins >= 15) Or (measureMode = MODE_LIMITED And runMins >= 40) Then
                 btnTestStop.PerformClick()
             End If
         End If
@@ -561,7 +561,7 @@ Partial Public Class frmMain
             runSecs = runSecs - 60
             runMins = runMins + 1
         End If
-        If measureMode = 1 Then
+        If measureMode = MODE_VARYINGPOWER Then
             If runMins >= 60 Then validTest = True
 
             If validTest Then
@@ -612,11 +612,11 @@ Partial Public Class frmMain
         accSecs = 0
         txtPowerGradient.Text = ""
         'if not a Non Cyclic test and cyclic test machine is at test count 2, set the count to 1 as test 3 is being entered
-        If measureMode = 2 Then
+        If measureMode = MODE_CYCLIC Then
             ' CyclicTestStatus cycles 1, 2, 1, 2. A snapshot of the previous run is taken only
             ' when moving to 2.
-            If CyclicTestStatus = 2 Then
-                CyclicTestStatus = 1
+            If CyclicTestStatus = CYCLIC_TWOTEST Then
+                CyclicTestStatus = CYCLIC_ONETEST
             Else
                 CyclicTestStatus = CyclicTestStatus + 1
                 ' The snapshot has to be taken before TestResults is cleared below, or
@@ -625,7 +625,7 @@ Partial Public Class frmMain
             End If
             txtTestCount.Text = CyclicTestStatus.ToString
         End If
-        If measureMode = 3 Then
+        If measureMode = MODE_LIMITED Then
             txtTestCrestResult.Visible = True
         Else
             txtTestCrestResult.Visible = False
@@ -640,7 +640,7 @@ Partial Public Class frmMain
         CrestMax = 0
 
         ' Set before writing the query, so it is already in place when the reply comes back.
-        typeReceived = 5
+        typeReceived = clsSTD.Requests.GETPOWERMEAS
         ppaCom.WriteLine("FQLOCK,CONSTANT," & expectedFrequencyTxb.Text)
         ppaCom.WriteLine("MULTIL,0")
         ' Slots 1 to 7 must stay in the order calcTest parses strings(0) to strings(6).
@@ -681,7 +681,7 @@ Partial Public Class frmMain
         grpAuto.Enabled = True
 
         txtInterval.Enabled = True
-        If Not measureMode = 0 Then
+        If Not measureMode = MODE_NONCYCLIC Then
             txtCountMins.Enabled = True
             txtCountSecs.Enabled = True
         End If
@@ -691,7 +691,7 @@ Partial Public Class frmMain
             txtTestMins.ForeColor = Color.Red
             txtTestSecs.ForeColor = Color.Red
         End If
-        If measureMode = 2 And CyclicTestStatus = 1 Then
+        If measureMode = MODE_CYCLIC And CyclicTestStatus = CYCLIC_ONETEST Then
             PreviousData = New DataManagement(GestioneDati) 'Copy current data to previous datastructure
         End If
 
@@ -726,20 +726,20 @@ Partial Public Class frmMain
             Exit Sub
         ElseIf Convert.ToInt16(txtCountMins.Text) = 0 And Convert.ToInt16(txtCountSecs.Text) = 0 Then
             Exit Sub
-        ElseIf measureMode = 0 And countMins < 15 Then
+        ElseIf measureMode = MODE_NONCYCLIC And countMins < 15 Then
             MsgBox("The Test time must be at least 15 minutes while performing a Non Cyclic test")
             Exit Sub
-        ElseIf measureMode = 1 And countMins < 60 Then
+        ElseIf measureMode = MODE_VARYINGPOWER And countMins < 60 Then
             MsgBox("The Test time must be at least 60 minutes while performing a Varying Power test")
             Exit Sub
-        ElseIf measureMode = 2 And countMins < 10 Then
+        ElseIf measureMode = MODE_CYCLIC And countMins < 10 Then
             MsgBox("The Test time must be at least 10 minutes while performing a Cyclic test")
             Exit Sub
         End If
         txtPowerGradient.Text = ""
-        If measureMode = 2 Then
-            If CyclicTestStatus = 2 Then
-                CyclicTestStatus = 1
+        If measureMode = MODE_CYCLIC Then
+            If CyclicTestStatus = CYCLIC_TWOTEST Then
+                CyclicTestStatus = CYCLIC_ONETEST
             Else
                 CyclicTestStatus = CyclicTestStatus + 1
                 ' As in btnTestStart, copy before CancellaTabella clears TestResults.
@@ -761,7 +761,7 @@ Partial Public Class frmMain
         crestMin = 10000
         CrestMax = 0
 
-        typeReceived = 5
+        typeReceived = clsSTD.Requests.GETPOWERMEAS
         ppaCom.WriteLine("FQLOCK,CONSTANT," & expectedFrequencyTxb.Text)
         ppaCom.WriteLine("MULTIL,0")
         ppaCom.WriteLine("MULTIL,1," & testPhase & ",1")
