@@ -311,7 +311,7 @@ Partial Class frmMain
         '
         'txtTestNotes
         '
-        Me.txtTestNotes.Location = New System.Drawing.Point(6, PRIME2)
+        Me.txtTestNotes.Location = New System.Drawing.Point(6, 19)
         Me.txtTestNotes.Multiline = True
         Me.txtTestNotes.Name = "txtTestNotes"
         Me.txtTestNotes.Size = New System.Drawing.Size(206, 84)
@@ -553,7 +553,7 @@ Partial Class frmMain
         '
         'txtDUTNotes
         '
-        Me.txtDUTNotes.Location = New System.Drawing.Point(6, PRIME2)
+        Me.txtDUTNotes.Location = New System.Drawing.Point(6, 19)
         Me.txtDUTNotes.Multiline = True
         Me.txtDUTNotes.Name = "txtDUTNotes"
         Me.txtDUTNotes.Size = New System.Drawing.Size(213, 85)
@@ -1076,7 +1076,7 @@ Partial Class frmMain
         'Label42
         '
         Me.Label42.AutoSize = True
-        Me.Label42.Location = New System.Drawing.Point(29, PRIME2)
+        Me.Label42.Location = New System.Drawing.Point(29, 19)
         Me.Label42.Name = "Label42"
         Me.Label42.Size = New System.Drawing.Size(30, 13)
         Me.Label42.TabIndex = 20
@@ -1085,7 +1085,7 @@ Partial Class frmMain
         'Label39
         '
         Me.Label39.AutoSize = True
-        Me.Label39.Location = New System.Drawing.Point(438, PRIME2)
+        Me.Label39.Location = New System.Drawing.Point(438, 19)
         Me.Label39.Name = "Label39"
         Me.Label39.Size = New System.Drawing.Size(114, 13)
         Me.Label39.TabIndex = 26
@@ -1094,7 +1094,7 @@ Partial Class frmMain
         'Label24
         '
         Me.Label24.AutoSize = True
-        Me.Label24.Location = New System.Drawing.Point(199, PRIME2)
+        Me.Label24.Location = New System.Drawing.Point(199, 19)
         Me.Label24.Name = "Label24"
         Me.Label24.Size = New System.Drawing.Size(97, 13)
         Me.Label24.TabIndex = 4
@@ -1457,7 +1457,7 @@ Partial Class frmMain
         Me.txtTestPowerAcc.Name = "txtTestPowerAcc"
         Me.txtTestPowerAcc.ReadOnly = True
         Me.txtTestPowerAcc.Size = New System.Drawing.Size(100, 20)
-        Me.txtTestPowerAcc.TabIndex = PRIME2
+        Me.txtTestPowerAcc.TabIndex = 19
         Me.txtTestPowerAcc.TabStop = False
         '
         'Label12
