@@ -21,7 +21,7 @@ Module excelComm
     Public Sub exportToExcel()
         Dim appExcel As Excel.Application
         Dim righeTotali As Integer
-        Dim strtLgth As Integer
+        Dim previousLastIndex As Integer
         Dim xlWsReport, LogSheet, xlWsAvgPowerChart, xlWsAccPowerChart, xlWsPowerChart, xlWsRmsReportChart, xlWsArmsReportChart As Excel.Worksheet
         Dim LogCopy, xlWsAvgPowerChartPr, xlWsAccPowerChartPr, xlWsPowerChartPr, xlWsRmsReportChartPr, xlWsArmsReportChartPr As Excel.Worksheet
         Dim xlWs As Excel.Worksheet
@@ -31,8 +31,7 @@ Module excelComm
         Dim DataArray(,) As Double
         Dim PreviousDataArray(,) As Double
         Dim averagesArray() As Double
-        Dim DesNum As Integer
-        Dim UsrDefaultFile, NotesText As String
+        Dim ChartTitleSuffix, NotesText As String
         Dim NotesHeight As Integer
         Dim ColWidth As Double
 
@@ -156,8 +155,8 @@ Module excelComm
 
 
             ' measureMode is re-read from frmMain at each branch. LogCopy, the *Pr sheets and
-            ' strtLgth are only assigned here, so every later use of them assumes the mode is
-            ' still cyclic.
+            ' previousLastIndex are only assigned here, so every later use of them assumes the mode
+            ' is still cyclic.
             If frmMain.measureMode = frmMain.MODE_CYCLIC Then
 
                 LogCopy = xlWb.Worksheets.Add()
@@ -178,10 +177,10 @@ Module excelComm
 
                 End With
                 ' Same last-index convention as righeTotali, applied to the previous log. The
-                ' previous log's data is in rows 2 to strtLgth + 2, and its length may differ from
-                ' the current log's.
-                strtLgth = PreviousData.NumeroRighe("TestResults") - 1
-                With LogCopy.Range("A1", "F" & strtLgth + 2)
+                ' previous log's data is in rows 2 to previousLastIndex + 2, and its length may
+                ' differ from the current log's.
+                previousLastIndex = PreviousData.NumeroRighe("TestResults") - 1
+                With LogCopy.Range("A1", "F" & previousLastIndex + 2)
                     .Borders.Weight = 2
                 End With
 
@@ -218,13 +217,13 @@ Module excelComm
                     .Interior.Color = RGB(220, 220, 220)
 
                 End With
-                With LogCopy.Range("A1", "F" & strtLgth + 2)
+                With LogCopy.Range("A1", "F" & previousLastIndex + 2)
                     .Borders.Weight = 2
                 End With
 
                 'COPIO DATI LOG 2 IN WS TEST
                 PreviousDataArray = PreviousData.SelezionaTabella("TestResults")
-                With LogCopy.Range("A2", "F" & strtLgth + 2)
+                With LogCopy.Range("A2", "F" & previousLastIndex + 2)
                     .Value = PreviousDataArray
                     .Cells.EntireColumn.AutoFit()
                 End With
@@ -246,16 +245,16 @@ Module excelComm
             xlWsArmsReportChart.Range("B1", "B" & righeTotali + 2).Value = LogSheet.Range("F1", "F" & righeTotali + 2).Value
 
             If frmMain.measureMode = frmMain.MODE_CYCLIC Then
-                xlWsAvgPowerChartPr.Range("A1", "A" & strtLgth + 2).Value = LogCopy.Range("A1", "A" & strtLgth + 2).Value
-                xlWsAvgPowerChartPr.Range("B1", "B" & strtLgth + 2).Value = LogCopy.Range("B1", "B" & strtLgth + 2).Value
-                xlWsAccPowerChartPr.Range("A1", "A" & strtLgth + 2).Value = LogCopy.Range("A1", "A" & strtLgth + 2).Value
-                xlWsAccPowerChartPr.Range("B1", "B" & strtLgth + 2).Value = LogCopy.Range("C1", "C" & strtLgth + 2).Value
-                xlWsPowerChartPr.Range("A1", "A" & strtLgth + 2).Value = LogCopy.Range("A1", "A" & strtLgth + 2).Value
-                xlWsPowerChartPr.Range("B1", "B" & strtLgth + 2).Value = LogCopy.Range("D1", "D" & strtLgth + 2).Value
-                xlWsRmsReportChartPr.Range("A1", "A" & strtLgth + 2).Value = LogCopy.Range("A1", "A" & strtLgth + 2).Value
-                xlWsRmsReportChartPr.Range("B1", "B" & strtLgth + 2).Value = LogCopy.Range("E1", "E" & strtLgth + 2).Value
-                xlWsArmsReportChartPr.Range("A1", "A" & strtLgth + 2).Value = LogCopy.Range("A1", "A" & strtLgth + 2).Value
-                xlWsArmsReportChartPr.Range("B1", "B" & strtLgth + 2).Value = LogCopy.Range("F1", "F" & strtLgth + 2).Value
+                xlWsAvgPowerChartPr.Range("A1", "A" & previousLastIndex + 2).Value = LogCopy.Range("A1", "A" & previousLastIndex + 2).Value
+                xlWsAvgPowerChartPr.Range("B1", "B" & previousLastIndex + 2).Value = LogCopy.Range("B1", "B" & previousLastIndex + 2).Value
+                xlWsAccPowerChartPr.Range("A1", "A" & previousLastIndex + 2).Value = LogCopy.Range("A1", "A" & previousLastIndex + 2).Value
+                xlWsAccPowerChartPr.Range("B1", "B" & previousLastIndex + 2).Value = LogCopy.Range("C1", "C" & previousLastIndex + 2).Value
+                xlWsPowerChartPr.Range("A1", "A" & previousLastIndex + 2).Value = LogCopy.Range("A1", "A" & previousLastIndex + 2).Value
+                xlWsPowerChartPr.Range("B1", "B" & previousLastIndex + 2).Value = LogCopy.Range("D1", "D" & previousLastIndex + 2).Value
+                xlWsRmsReportChartPr.Range("A1", "A" & previousLastIndex + 2).Value = LogCopy.Range("A1", "A" & previousLastIndex + 2).Value
+                xlWsRmsReportChartPr.Range("B1", "B" & previousLastIndex + 2).Value = LogCopy.Range("E1", "E" & previousLastIndex + 2).Value
+                xlWsArmsReportChartPr.Range("A1", "A" & previousLastIndex + 2).Value = LogCopy.Range("A1", "A" & previousLastIndex + 2).Value
+                xlWsArmsReportChartPr.Range("B1", "B" & previousLastIndex + 2).Value = LogCopy.Range("F1", "F" & previousLastIndex + 2).Value
             End If
 
 
@@ -267,7 +266,7 @@ Module excelComm
 
             ' Suffix appended to every chart title: " - serial - date - time", taken from the form
             ' fields.
-            UsrDefaultFile = " - " & frmMain.txtDeviceSerial.Text & " - " & frmMain.txtTestDate.Text & " - " & frmMain.txtTestTime.Text
+            ChartTitleSuffix = " - " & frmMain.txtDeviceSerial.Text & " - " & frmMain.txtTestDate.Text & " - " & frmMain.txtTestTime.Text
 
             If frmMain.measureMode = frmMain.MODE_CYCLIC Then
                 With xlChtAveragePower
@@ -279,7 +278,7 @@ Module excelComm
                     ' Range(cell1, cell2) with two column ranges gives their bounding block
                     ' A1:B(last). This includes the header row.
                     .SetSourceData(xlWsAvgPowerChart.Range("A1:A" & righeTotali + 2, "B1:B" & righeTotali + 2), Excel.XlRowCol.xlColumns)
-                    .ChartTitle.Text = "Average Power" & UsrDefaultFile
+                    .ChartTitle.Text = "Average Power" & ChartTitleSuffix
                 End With
 
                 xlSeriesCollectionAvg = xlChtAveragePower.SeriesCollection
@@ -302,10 +301,10 @@ Module excelComm
                 End With
                 With xlSeriesAvgLog2
                     .Name = "Log2 Average Power"
-                    ' The previous log uses its own length, strtLgth, so the two series can have
-                    ' different numbers of points.
-                    .XValues = xlWsAvgPowerChartPr.Range("A2:A" & strtLgth + 2)
-                    .Values = xlWsAvgPowerChartPr.Range("B2:B" & strtLgth + 2)
+                    ' The previous log uses its own length, previousLastIndex, so the two series can
+                    ' have different numbers of points.
+                    .XValues = xlWsAvgPowerChartPr.Range("A2:A" & previousLastIndex + 2)
+                    .Values = xlWsAvgPowerChartPr.Range("B2:B" & previousLastIndex + 2)
                     .MarkerSize = 3
                 End With
             Else
@@ -314,7 +313,7 @@ Module excelComm
                     .ChartType = Excel.XlChartType.xlXYScatterLines
                     .Visible = Excel.XlSheetVisibility.xlSheetVisible
                     .SetSourceData(xlWsAvgPowerChart.Range("A1:A" & righeTotali + 2, "B1:B" & righeTotali + 2), Excel.XlRowCol.xlColumns)
-                    .ChartTitle.Text = "Average Power" & UsrDefaultFile
+                    .ChartTitle.Text = "Average Power" & ChartTitleSuffix
                     ' With a single series the legend is removed. In cyclic mode it is kept
                     ' because it names Log1 and Log2.
                     .Legend.Delete()
@@ -342,7 +341,7 @@ Module excelComm
                     .ChartType = Excel.XlChartType.xlXYScatterLines
                     .Visible = Excel.XlSheetVisibility.xlSheetVisible
                     .SetSourceData(xlWsAccPowerChart.Range("A1:A" & righeTotali + 2, "B1:B" & righeTotali + 2), Excel.XlRowCol.xlColumns)
-                    .ChartTitle.Text = "Accumulated Power" & UsrDefaultFile
+                    .ChartTitle.Text = "Accumulated Power" & ChartTitleSuffix
                 End With
 
 
@@ -362,8 +361,8 @@ Module excelComm
                 End With
                 With xlSeriesAccLog2
                     .Name = "Log2 Accumulated Power"
-                    .XValues = xlWsAccPowerChartPr.Range("A2:A" & strtLgth + 2)
-                    .Values = xlWsAccPowerChartPr.Range("B2:B" & strtLgth + 2)
+                    .XValues = xlWsAccPowerChartPr.Range("A2:A" & previousLastIndex + 2)
+                    .Values = xlWsAccPowerChartPr.Range("B2:B" & previousLastIndex + 2)
                     .MarkerSize = 3
                 End With
             Else
@@ -373,7 +372,7 @@ Module excelComm
                     .ChartType = Excel.XlChartType.xlXYScatterLines
                     .Visible = Excel.XlSheetVisibility.xlSheetVisible
                     .SetSourceData(xlWsAccPowerChart.Range("A1:A" & righeTotali + 2, "B1:B" & righeTotali + 2), Excel.XlRowCol.xlColumns)
-                    .ChartTitle.Text = "Accumulated Power" & UsrDefaultFile
+                    .ChartTitle.Text = "Accumulated Power" & ChartTitleSuffix
                     .Legend.Delete()
                 End With
 
@@ -398,7 +397,7 @@ Module excelComm
                     .ChartType = Excel.XlChartType.xlXYScatterLines
                     .Visible = Excel.XlSheetVisibility.xlSheetVisible
                     .SetSourceData(xlWsPowerChart.Range("A1:A" & righeTotali + 2, "B1:B" & righeTotali + 2), Excel.XlRowCol.xlColumns)
-                    .ChartTitle.Text = "Power" & UsrDefaultFile
+                    .ChartTitle.Text = "Power" & ChartTitleSuffix
 
 
                 End With
@@ -420,8 +419,8 @@ Module excelComm
                 End With
                 With xlSeriesPowLog2
                     .Name = "Log2 Power"
-                    .XValues = xlWsPowerChartPr.Range("A2:A" & strtLgth + 2)
-                    .Values = xlWsPowerChartPr.Range("B2:B" & strtLgth + 2)
+                    .XValues = xlWsPowerChartPr.Range("A2:A" & previousLastIndex + 2)
+                    .Values = xlWsPowerChartPr.Range("B2:B" & previousLastIndex + 2)
                     .MarkerSize = 3
                 End With
 
@@ -431,7 +430,7 @@ Module excelComm
                     .ChartType = Excel.XlChartType.xlXYScatterLines
                     .Visible = Excel.XlSheetVisibility.xlSheetVisible
                     .SetSourceData(xlWsPowerChart.Range("A1:A" & righeTotali + 2, "B1:B" & righeTotali + 2), Excel.XlRowCol.xlColumns)
-                    .ChartTitle.Text = "Power" & UsrDefaultFile
+                    .ChartTitle.Text = "Power" & ChartTitleSuffix
                     .Legend.Delete()
 
                 End With
@@ -456,7 +455,7 @@ Module excelComm
                     .ChartType = Excel.XlChartType.xlXYScatterLines
                     .Visible = Excel.XlSheetVisibility.xlSheetVisible
                     .SetSourceData(xlWsRmsReportChart.Range("A1:A" & righeTotali + 2, "B1:B" & righeTotali + 2), Excel.XlRowCol.xlColumns)
-                    .ChartTitle.Text = "Vrms" & UsrDefaultFile
+                    .ChartTitle.Text = "Vrms" & ChartTitleSuffix
                 End With
 
 
@@ -476,8 +475,8 @@ Module excelComm
                 End With
                 With xlSeriesRLog2
                     .Name = "Log2 Vrms"
-                    .XValues = xlWsRmsReportChartPr.Range("A2:A" & strtLgth + 2)
-                    .Values = xlWsRmsReportChartPr.Range("B2:B" & strtLgth + 2)
+                    .XValues = xlWsRmsReportChartPr.Range("A2:A" & previousLastIndex + 2)
+                    .Values = xlWsRmsReportChartPr.Range("B2:B" & previousLastIndex + 2)
                     .MarkerSize = 3
                 End With
             Else
@@ -486,7 +485,7 @@ Module excelComm
                     .ChartType = Excel.XlChartType.xlXYScatterLines
                     .Visible = Excel.XlSheetVisibility.xlSheetVisible
                     .SetSourceData(xlWsRmsReportChart.Range("A1:A" & righeTotali + 2, "B1:B" & righeTotali + 2), Excel.XlRowCol.xlColumns)
-                    .ChartTitle.Text = "Vrms" & UsrDefaultFile
+                    .ChartTitle.Text = "Vrms" & ChartTitleSuffix
                     .Legend.Delete()
 
                 End With
@@ -511,7 +510,7 @@ Module excelComm
                     .ChartType = Excel.XlChartType.xlXYScatterLines
                     .Visible = Excel.XlSheetVisibility.xlSheetVisible
                     .SetSourceData(xlWsArmsReportChart.Range("A1:A" & righeTotali + 2, "B1:B" & righeTotali + 2), Excel.XlRowCol.xlColumns)
-                    .ChartTitle.Text = "Arms" & UsrDefaultFile
+                    .ChartTitle.Text = "Arms" & ChartTitleSuffix
                 End With
 
                 xlSeriesCollectionA = xlChtArmsChart.SeriesCollection
@@ -530,8 +529,8 @@ Module excelComm
                 End With
                 With xlSeriesALog2
                     .Name = "Log2 Arms"
-                    .XValues = xlWsArmsReportChartPr.Range("A2:A" & strtLgth + 2)
-                    .Values = xlWsArmsReportChartPr.Range("B2:B" & strtLgth + 2)
+                    .XValues = xlWsArmsReportChartPr.Range("A2:A" & previousLastIndex + 2)
+                    .Values = xlWsArmsReportChartPr.Range("B2:B" & previousLastIndex + 2)
                     .MarkerSize = 3
                 End With
             Else
@@ -540,7 +539,7 @@ Module excelComm
                     .ChartType = Excel.XlChartType.xlXYScatterLines
                     .Visible = Excel.XlSheetVisibility.xlSheetVisible
                     .SetSourceData(xlWsArmsReportChart.Range("A1:A" & righeTotali + 2, "B1:B" & righeTotali + 2), Excel.XlRowCol.xlColumns)
-                    .ChartTitle.Text = "Arms" & UsrDefaultFile
+                    .ChartTitle.Text = "Arms" & ChartTitleSuffix
                     .Legend.Delete()
 
                 End With
@@ -605,8 +604,6 @@ Module excelComm
             End With
 
             xlWsReport.Range("A4").Value = "Device Under Test"
-
-            DesNum = Asc("A")
 
             InfoEx(1).Nome = "Brand"
             InfoEx(2).Nome = "Model"
@@ -966,7 +963,7 @@ Module excelComm
                 ' divides by the difference in duration in hours. For example, a previous mean of
                 ' 2.00 W over 10800 s and a current average of 1.98 W over 3600 s give (2.00 -
                 ' 1.98) / 2 = 0.01 W per hour.
-                previousDatasize = strtLgth
+                previousDatasize = previousLastIndex
                 currentSecs = righeTotali * frmMain.intervalSecs
                 previousAvg = 0
                 currentAvg = CDbl(GestioneDati.SelezionaValore("TestConditions", "TestPowerAvg")("ValoreStr"))

@@ -190,15 +190,15 @@ Partial Public Class frmMain
 
         strings = buffer.Split(","c)
         ' A reply with fewer than seven fields is re-requested once. A second short reply in a row
-        ' stops the test or the countdown and reports a failure. The flag c is cleared as soon as a
-        ' full reply arrives, or when the test is stopped.
+        ' stops the test or the countdown and reports a failure. The flag askedAgain is cleared as
+        ' soon as a full reply arrives, or when the test is stopped.
         If strings.GetLength(0) < 7 Then
-            If c = False Then
-                c = True
+            If askedAgain = False Then
+                askedAgain = True
                 ppaCom.WriteLine("MULTIL?")
                 Exit Sub
             End If
-            c = False
+            askedAgain = False
             testTimer.Stop()
             countTimer.Stop()
             MsgBox("Communications with the instrument have failed, stopping the test")
@@ -206,7 +206,7 @@ Partial Public Class frmMain
             Exit Sub
         End If
 
-        c = False
+        askedAgain = False
 
         data(1) = Convert.ToDouble(SeparatoriNumeri.ModificaSeparatoreDecimale(strings(0))) ' Frequency 
         data(2) = Convert.ToDouble(SeparatoriNumeri.ModificaSeparatoreDecimale(strings(1))) ' Applied Power

@@ -150,7 +150,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Set when calcTest has asked again after a short reply, so a second one stops the test.
     ''' </summary>
-    Private c As Boolean
+    Private askedAgain As Boolean
 
     Private Interf As Integer                   ' Serial = 0, TCPIP = 1
 
