@@ -99,12 +99,8 @@ Public Class DataManagement
     End Sub
 
     Public Function TrovareRiga_TestResults(Time As Double) As DataRow
-        Dim Riga As DataRow
-
         ' Matches the Double key exactly and returns Nothing when no row has that Time.
-        Riga = tab_TestResults.Rows.Find(Time)
-
-        Return Riga
+        Return tab_TestResults.Rows.Find(Time)
 
     End Function
 
@@ -129,14 +125,11 @@ Public Class DataManagement
         Else
             Riga = Nothing
         End If
-        tab_Temp = Nothing
         Return Riga
     End Function
 
     Public Function NumeroRighe(NomeTabella As String) As Integer
-        Dim RigheTot As Integer
-        RigheTot = ds_ST.Tables(NomeTabella).Rows.Count
-        Return RigheTot
+        Return ds_ST.Tables(NomeTabella).Rows.Count
     End Function
 
     Public Function SelezionaColonna(NomeTabella As String, NomeColonna As String) As Double()
@@ -154,7 +147,6 @@ Public Class DataManagement
             DataSrc(i) = Riga(NomeColonna)
             i = i + 1
         Next
-        tab_Temp = Nothing
         Return DataSrc
     End Function
 
@@ -178,7 +170,6 @@ Public Class DataManagement
     
             i = i + 1
         Next
-        tab_Temp = Nothing
         Return DataSrc
     End Function
 

@@ -57,16 +57,12 @@ Public Class ppacom
         Return ERR_TIMEOUT
     End Function
 
-    Dim buffer As String
-
     Function ReadLine() As String
         If IsLan() = True Then
-            buffer = ppaLanPort.ReadLine()
-            Return buffer
+            Return ppaLanPort.ReadLine()
         Else
             If ppaComPort.IsOpen Then
-                buffer = ppaComPort.ReadLine()
-                Return buffer
+                Return ppaComPort.ReadLine()
             End If
         End If
         ' On a closed serial port an empty string comes back, with no error code.
@@ -78,7 +74,6 @@ Public Class ppacom
         If IsLan() = True Then
             Dim words As String() = Address.Split(New Char() {"."c})
             Dim ip(3) As Integer
-            Dim Value As String
             Dim isnum As Boolean
             Dim i As Integer = 0
 
@@ -92,8 +87,7 @@ Public Class ppacom
                 End If
             Next
 
-            Value = ip(0) & "." & ip(1) & "." & ip(2) & "." & ip(3)
-            Return ppaLanPort.Open(Value)
+            Return ppaLanPort.Open(ip(0) & "." & ip(1) & "." & ip(2) & "." & ip(3))
 
         Else
 
