@@ -80,8 +80,8 @@ Partial Public Class frmMain
                 Case clsSTD.Requests.CONTINUOUSCALCMSUREMENT
                     BeginInvoke(New StringSubPointer(AddressOf setNominalVFreqCrest), ppaCom.ReadLine())
                 Case clsSTD.Requests.GETPOWERMEAS
-                    ' Only a failed ReadLine is caught. An exception inside calcTest happens later, on
-                    ' the UI thread, outside this Try.
+                    ' A timed-out ReadLine stops the test here; other failures reach the outer Catch. An
+                    ' exception inside calcTest happens later, on the UI thread, outside both.
                     Try
                         BeginInvoke(New StringSubPointer(AddressOf calcTest), ppaCom.ReadLine())
                     Catch timeoutEx As System.TimeoutException
@@ -89,9 +89,6 @@ Partial Public Class frmMain
                         Invoke(New MethodInvoker(AddressOf btnStopCount.PerformClick))
                         Invoke(New MethodInvoker(AddressOf countTimer.Stop))
                         Invoke(New MethodInvoker(Sub() MsgBox("Reading from instrument timed out, Communication with the instrument may have been interupted")))
-                    Catch ex As Exception
-                        Invoke(New MethodInvoker(Sub() MsgBox("Unable to read data")))
-
                     End Try
             End Select
         Catch ex As Exception
