@@ -148,24 +148,26 @@ Public Class MeasureTests
                      form.rbtnLimitedDurationModes.Checked = True
                      form.txtCountMins.Text = "02"
                      form.txtInterval.Text = "60"
+                     ' The countdown that runs to its end goes last: its last reading comes after it
+                     ' ends, and a countdown started then could take that reading as its own.
+                     ' A reply that never ends aborts the countdown.
                      form.btnCountDown.PerformClick()
                      Assert.False(form.btnCountDown.Enabled Or form.grpManual.Enabled)
-                     Tick(form, "countTimer_Tick")
-                     Assert.Equal("01:00", form.txtCountMins.Text & ":" & form.txtCountSecs.Text)
-                     GetType(frmMain).GetMethod("countTimer_Tick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {Nothing, EventArgs.Empty})
-                     Assert.Equal("00:00", form.txtCountMins.Text & ":" & form.txtCountSecs.Text)
-                     Assert.True(form.btnCountDown.Enabled And form.grpManual.Enabled And form.btnExport.Enabled And form.txtInterval.Enabled)
+                     Assert.Null(ReplyNeverEnds(form))
+                     Assert.True(form.btnCountDown.Enabled And form.grpManual.Enabled)
 
-                     form.txtCountMins.Text = "02"
                      form.btnCountDown.PerformClick()
                      Tick(form, "countTimer_Tick")
                      form.btnStopCount.PerformClick()
                      Assert.True(form.btnCountDown.Enabled And form.grpManual.Enabled And form.btnExport.Enabled And form.txtCountMins.Enabled)
 
-                     ' A reply that never ends aborts the countdown.
+                     form.txtCountMins.Text = "02"
                      form.btnCountDown.PerformClick()
-                     Assert.Null(ReplyNeverEnds(form))
-                     Assert.True(form.btnCountDown.Enabled And form.grpManual.Enabled)
+                     Tick(form, "countTimer_Tick")
+                     Assert.Equal("01:00", form.txtCountMins.Text & ":" & form.txtCountSecs.Text)
+                     GetType(frmMain).GetMethod("countTimer_Tick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {Nothing, EventArgs.Empty})
+                     Assert.Equal("00:00", form.txtCountMins.Text & ":" & form.txtCountSecs.Text)
+                     Assert.True(form.btnCountDown.Enabled And form.grpManual.Enabled And form.btnExport.Enabled And form.txtInterval.Enabled)
                  End Sub)
             Pump(Function() analyser.Received.Count(Function(c) c = "FQLOCK,OFF") = 3)
         End Using
